@@ -47,7 +47,7 @@ Public Module [Object]
                         Else
                             xml.AppendLine("<" & attr.PropertyName & ">" & EscapeValue(p.GetValue(self).ToString()) & "</" & attr.PropertyName & ">")
                         End If
-                    Case ComponentModel.XmlPropertyType.Element
+                    Case ComponentModel.XmlPropertyType.TagAttribute
                         ' With fewer than three names it falls back to add/key/value, giving lines
                         ' like <add key="Name" value="x"/>.
                         If tagName.Length < 3 Then
