@@ -20,9 +20,8 @@ Public Module [Object]
     End Function
 
     ''' <summary>
-    ''' Attribute-kind properties are collected on the root tag, and Tag and Element kinds become
-    ''' child lines. If any child line exists, the collected attributes are not written. With
-    ''' neither, the result is an empty string.
+    ''' Attribute-kind properties are collected on the root tag, and Tag and TagAttribute kinds
+    ''' become child lines. With neither, the result is an empty string.
     ''' </summary>
     <Extension()> _
     Public Function ToXml(ByVal self As Object, ByVal tagName() As String, ByVal rootName As String) As String
@@ -62,7 +61,7 @@ Public Module [Object]
             End If
         Next
         If (Not [String].IsNullOrEmpty(xml.ToString())) Then
-            Return "<" & rootName & ">" + vbNewLine + xml.ToString() + vbNewLine + "</" & rootName & ">"
+            Return "<" & rootName & element & ">" + vbNewLine + xml.ToString() + vbNewLine + "</" & rootName & ">"
         ElseIf (Not [String].IsNullOrEmpty(element)) Then
             Return "<" & rootName & element & "/>"
         Else
