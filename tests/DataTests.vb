@@ -21,12 +21,12 @@ Namespace Tests
 
         <Fact>
         Public Sub ProviderCachesInstancesAndInvokes()
-            Dim shop As New ShopProvider("Shop")
-            Assert.Equal("Xml", shop.DataType)
-            Dim goods As Shop.Data.Xml.Goods = shop.GetInstance(Of Shop.Data.Xml.Goods)("Goods")
+            Dim byConvention As New ShopProvider("Shop")
+            Assert.Equal("Xml", byConvention.DataType)
+            Dim goods As Shop.Data.Xml.Goods = byConvention.GetInstance(Of Shop.Data.Xml.Goods)("Goods")
             Assert.NotNull(goods)
-            Assert.Same(goods, shop.GetInstance(Of Shop.Data.Xml.Goods)("Goods"))
-            Assert.NotSame(goods, shop.NewInstance(Of Shop.Data.Xml.Goods)("Goods"))
+            Assert.Same(goods, byConvention.GetInstance(Of Shop.Data.Xml.Goods)("Goods"))
+            Assert.NotSame(goods, byConvention.NewInstance(Of Shop.Data.Xml.Goods)("Goods"))
 
             Dim formatted As New ShopProvider("Shop.Data.Xml")
             Assert.Null(formatted.NewInstance(Of Shop.Data.Xml.Goods)("Goods"))
