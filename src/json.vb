@@ -16,12 +16,12 @@ Public NotInheritable Class Json
             If subJson.IndexOf("{") < 0 AndAlso subJson.IndexOf("}") < 0 Then
                 Dim arrJson() As String = [String].Split(subJson, ",")
                 For Each property_value As String In arrJson
-                    ' Pieces with no key before the first colon are skipped. Only the first two
-                    ' parts of each pair are used, and a repeated key adds another value under
-                    ' that key.
+                    ' Pieces with no key before the first colon are skipped. The value is all that
+                    ' follows the first colon, spaces and quotes are trimmed from both, and a
+                    ' repeated key adds another value under that key.
                     If Not [String].IsNullOrEmpty(property_value) AndAlso property_value.IndexOf(":") > 0 Then
-                        Dim arrValue() As String = [String].Split(property_value, ":")
-                        Add(arrValue(0), arrValue(1))
+                        Dim arrValue() As String = property_value.Split(New Char() {":"c}, 2)
+                        Add(arrValue(0).Trim().Trim(""""c), arrValue(1).Trim().Trim(""""c))
                     End If
                 Next property_value
 

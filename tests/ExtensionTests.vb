@@ -120,6 +120,9 @@ Namespace Tests
             Dim pairs As New Json("{a:1,b:2}")
             Assert.Equal("1", pairs("a"))
             Assert.Equal("2", pairs("b"))
+            Dim quoted As New Json("{""name"": ""Ann"", ""at"": ""12:30""}")
+            Assert.Equal("Ann", quoted("name"))
+            Assert.Equal("12:30", quoted("at"))
             Assert.Empty(New Json("a:1"))
             Assert.Empty(New Json("{a:{b:1}}"))
         End Sub
