@@ -126,7 +126,7 @@ Namespace Tests
             Assert.Equal(New ComponentModel.WebEditorAttribute(True, "rows", "p"), properties("Text").WebEditorAttribute())
             Assert.Equal(ComponentModel.XmlAttribute.No, properties("Text").XmlAttribute())
             Assert.Equal(ComponentModel.EditAttribute.No, properties("Title").EditAttribute())
-            Assert.Null(properties("Title").WebEditorAttribute())
+            Assert.Equal(ComponentModel.WebEditorAttribute.No, properties("Title").WebEditorAttribute())
         End Sub
     End Class
 End Namespace

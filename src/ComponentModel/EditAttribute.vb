@@ -113,8 +113,7 @@ Public NotInheritable Class EditAttribute
 End Class
 
 ''' <summary>
-''' Equals compares Editable, Attributes and Children. No, Yes and Default here are EditAttribute
-''' instances, not WebEditorAttribute.
+''' Equals compares Editable, Attributes and Children.
 ''' </summary>
 <AttributeUsage(AttributeTargets.All)>
 Public NotInheritable Class WebEditorAttribute
@@ -157,9 +156,9 @@ Public NotInheritable Class WebEditorAttribute
         End Get
     End Property
 
-    Public Shared ReadOnly No As EditAttribute = New EditAttribute(False)
-    Public Shared ReadOnly Yes As EditAttribute = New EditAttribute(True)
-    Public Shared ReadOnly [Default] As EditAttribute = EditAttribute.No
+    Public Shared ReadOnly No As WebEditorAttribute = New WebEditorAttribute(False)
+    Public Shared ReadOnly Yes As WebEditorAttribute = New WebEditorAttribute(True)
+    Public Shared ReadOnly [Default] As WebEditorAttribute = WebEditorAttribute.No
 
     Public Overrides Function Equals(ByVal obj As Object) As Boolean
         If Object.ReferenceEquals(obj, Me) Then
@@ -178,9 +177,7 @@ Public NotInheritable Class WebEditorAttribute
     Private _isDefault As Boolean
 
     Public Overrides Function IsDefaultAttribute() As Boolean
-        ' EditAttribute.Default is not a WebEditorAttribute, so Equals returns False and the
-        ' result is _isDefault alone.
-        Return If(Equals(EditAttribute.Default), True, _isDefault)
+        Return If(Equals([Default]), True, _isDefault)
     End Function
 End Class
 End Namespace

@@ -14,9 +14,7 @@ Public NotInheritable Class XmlAttribute
         _PropertyType = type
         _PropertyName = name
         _CData = data
-        ' _isDefault requires PropertyType Attribute, while No and Default use Tag. The Tag case
-        ' is caught by Equals(Default) in IsDefaultAttribute.
-        _isDefault = Not able AndAlso type = XmlPropertyType.Attribute AndAlso name = "" AndAlso Not data
+        _isDefault = Not able AndAlso type = XmlPropertyType.Tag AndAlso name = "" AndAlso Not data
     End Sub
 
     Private _Xmlable As Boolean
@@ -88,7 +86,7 @@ Public NotInheritable Class XmlAttribute
     Private _isDefault As Boolean
 
     ''' <summary>
-    ''' True for values equal to No, or for the unnamed, non-CData, Attribute-typed combination.
+    ''' True for values equal to No and Default: not Xmlable, Tag, unnamed, no CData.
     ''' </summary>
     Public Overrides Function IsDefaultAttribute() As Boolean
         Return If(Equals([Default]), True, _isDefault)
