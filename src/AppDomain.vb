@@ -9,13 +9,15 @@ Public Module AppDomain
     ''' </summary>
     <Extension()> _
     Public Function MacAddress(ByVal self As System.AppDomain) As String
-        Dim mc As New ManagementClass("Win32_NetworkAdapterConfiguration")
-        Dim moc As ManagementObjectCollection = mc.GetInstances()
-        For Each mo As ManagementObject In moc
-            If CBool(mo("IPEnabled")) Then
-                Return mo("MACAddress").ToString()
-            End If
-        Next
+        Using mc As New ManagementClass("Win32_NetworkAdapterConfiguration"), moc As ManagementObjectCollection = mc.GetInstances()
+            For Each mo As ManagementObject In moc
+                Using mo
+                    If CBool(mo("IPEnabled")) Then
+                        Return mo("MACAddress").ToString()
+                    End If
+                End Using
+            Next
+        End Using
         Return String.Empty
     End Function
 
@@ -25,13 +27,15 @@ Public Module AppDomain
     ''' </summary>
     <Extension()> _
     Public Function IPAddress(ByVal self As System.AppDomain) As String()
-        Dim mc As New ManagementClass("Win32_NetworkAdapterConfiguration")
-        Dim moc As ManagementObjectCollection = mc.GetInstances()
-        For Each mo As ManagementObject In moc
-            If CBool(mo("IPEnabled")) Then
-                Return CType(mo("IPAddress"), String())
-            End If
-        Next
+        Using mc As New ManagementClass("Win32_NetworkAdapterConfiguration"), moc As ManagementObjectCollection = mc.GetInstances()
+            For Each mo As ManagementObject In moc
+                Using mo
+                    If CBool(mo("IPEnabled")) Then
+                        Return CType(mo("IPAddress"), String())
+                    End If
+                End Using
+            Next
+        End Using
         Return New String() {}
     End Function
 

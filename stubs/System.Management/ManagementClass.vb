@@ -4,6 +4,7 @@
 Imports System.Net.NetworkInformation
 
 Public Class ManagementClass
+    Implements IDisposable
     Private _Path As String
 
     Public Sub New(ByVal path As String)
@@ -20,10 +21,14 @@ Public Class ManagementClass
         Next
         Return New ManagementObjectCollection(items)
     End Function
+
+    ' Holds no handle to release.
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
 
 Public Class ManagementObjectCollection
-    Implements IEnumerable
+    Implements IEnumerable, IDisposable
 
     Private _Items As List(Of ManagementObject)
 
@@ -34,6 +39,10 @@ Public Class ManagementObjectCollection
     Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
         Return _Items.GetEnumerator()
     End Function
+
+    ' Holds no handle to release.
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
 
 ''' <summary>
@@ -41,6 +50,7 @@ End Class
 ''' (upper-case hex pairs joined by ':') and IPAddress (its addresses).
 ''' </summary>
 Public Class ManagementObject
+    Implements IDisposable
     Private _Properties As New Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
     Friend Sub New(ByVal adapter As NetworkInterface)
@@ -62,4 +72,8 @@ Public Class ManagementObject
             Return _Properties(propertyName)
         End Get
     End Property
+
+    ' Holds no handle to release.
+    Public Sub Dispose() Implements IDisposable.Dispose
+    End Sub
 End Class
