@@ -24,17 +24,15 @@ Public MustInherit Class XmlBase
                 Select Case attr.PropertyType
                     Case XmlPropertyType.Attribute
                         attributes.Append(" " & name & "=""" & System.Security.SecurityElement.Escape(p.GetValue(Me).ToString()) & """")
-                        Exit Select
                     Case XmlPropertyType.Tag
                         If p.PropertyType.IsArray Then
-                            Dim obj As Object
                             ' Array entries whose direct base is XmlBase render as their own
                             ' element, named after their type, with no wrapper for the array.
                             ' Other entries each get a tag named after the property. An empty
                             ' array emits nothing.
-                            For Each obj In CType(p.GetValue(Me), Object())
+                            For Each obj As Object In CType(p.GetValue(Me), Object())
                                 If obj.GetType.BaseType Is GetType(XmlBase) Then
-                                    element.Append(CType(obj, XmlBase).ToString())
+                                    element.Append(obj.ToString())
                                 Else
                                     element.Append("<" & name & ">")
                                     If attr.CData Then
@@ -51,7 +49,7 @@ Public MustInherit Class XmlBase
                             ' Only direct subclasses of XmlBase nest this way. A deeper subclass
                             ' falls through to the plain-text branch.
                             If p.PropertyType.BaseType Is GetType(XmlBase) Then
-                                element.Append(CType(p.GetValue(Me), XmlBase).ToString())
+                                element.Append(p.GetValue(Me).ToString())
                             Else
                                 element.Append("<" & name & ">")
                                 If attr.CData Then
@@ -64,7 +62,6 @@ Public MustInherit Class XmlBase
                                 element.AppendLine("</" & name & ">")
                             End If
                         End If
-                        Exit Select
                 End Select
             End If
         Next p
