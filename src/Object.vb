@@ -25,10 +25,9 @@ Public Module [Object]
     ''' </summary>
     <Extension()> _
     Public Function ToXml(ByVal self As Object, ByVal tagName() As String, ByVal rootName As String) As String
-        Dim coll As PropertyDescriptorCollection = TypeDescriptor.GetProperties(self)
         Dim xml As New System.Text.StringBuilder
-        Dim element As String = ""
-        For Each p As System.ComponentModel.PropertyDescriptor In coll
+        Dim attributes As String = ""
+        For Each p As System.ComponentModel.PropertyDescriptor In TypeDescriptor.GetProperties(self)
             ' Every property of self must carry an XmlAttribute and hold a non-Nothing value,
             ' because both are dereferenced without checks.
             Dim attr As ComponentModel.XmlAttribute = p.XmlAttribute
@@ -36,9 +35,9 @@ Public Module [Object]
                 Select Case attr.PropertyType
                     Case ComponentModel.XmlPropertyType.Attribute
                         If (attr.PropertyName = "") Then
-                            element += (" " & p.Name & "=""" & EscapeValue(p.GetValue(self).ToString()) & """")
+                            attributes += (" " & p.Name & "=""" & EscapeValue(p.GetValue(self).ToString()) & """")
                         Else
-                            element += (" " & attr.PropertyName & "=""" & EscapeValue(p.GetValue(self).ToString()) & """")
+                            attributes += (" " & attr.PropertyName & "=""" & EscapeValue(p.GetValue(self).ToString()) & """")
                         End If
                     Case ComponentModel.XmlPropertyType.Tag
                         If (attr.PropertyName = "") Then
@@ -61,9 +60,9 @@ Public Module [Object]
             End If
         Next
         If (Not [String].IsNullOrEmpty(xml.ToString())) Then
-            Return "<" & rootName & element & ">" + vbNewLine + xml.ToString() + vbNewLine + "</" & rootName & ">"
-        ElseIf (Not [String].IsNullOrEmpty(element)) Then
-            Return "<" & rootName & element & "/>"
+            Return "<" & rootName & attributes & ">" + vbNewLine + xml.ToString() + vbNewLine + "</" & rootName & ">"
+        ElseIf (Not [String].IsNullOrEmpty(attributes)) Then
+            Return "<" & rootName & attributes & "/>"
         Else
             Return ""
         End If
