@@ -11,11 +11,11 @@ Public MustInherit Class ProviderBase
         _Provider = String.Empty
         ' This is Nothing when the provider type cannot be loaded, and InvokeMethod then fails on
         ' GetType.
-        _Object = Activator.GetProviderInstance(_ModelName)
+        _ProviderInstance = Activator.GetProviderInstance(_ModelName)
     End Sub
 
     Private _ModelName As String
-    Private _Object As Object
+    Private _ProviderInstance As Object
     Private _Provider As String
 
     Public Property Provider() As String
@@ -45,8 +45,8 @@ Public MustInherit Class ProviderBase
         Else
             ' A non-empty Provider is a format string whose {0} takes the class name. For example,
             ' "My.Data.{0},My.Data" with "User" gives "My.Data.User,My.Data".
-            Dim key As String = String.Format(_Provider, className)
-            Return CType(System.Activator.CreateInstance(System.Type.GetType(key, False, True)), T)
+            Dim typeName As String = String.Format(_Provider, className)
+            Return CType(System.Activator.CreateInstance(System.Type.GetType(typeName, False, True)), T)
         End If
     End Function
 
@@ -55,16 +55,14 @@ Public MustInherit Class ProviderBase
         ' creation. Setting Provider after first use still returns the cached instance.
         Dim key As String = "Zenvanex." & _ModelName & ".Data." & DataType & "." & className
         If BaseGet(key) Is Nothing Then
-            Dim obj As T = NewInstance(Of T)(className)
-            BaseAdd(key, obj)
+            BaseAdd(key, NewInstance(Of T)(className))
         End If
 
         Return CType(BaseGet(key), T)
     End Function
 
     Public Function InvokeMethod(ByVal name As String, ByVal flags As BindingFlags, ByVal target As Object, ByVal args() As Object) As Object
-        Dim t As Type = _Object.GetType()
-        Return t.InvokeMember(name, flags, Nothing, target, args)
+        Return _ProviderInstance.GetType().InvokeMember(name, flags, Nothing, target, args)
     End Function
 End Class
 End Namespace
