@@ -200,8 +200,8 @@ Public Module [String]
                 ' Key and IV are hex text. TripleDES takes a 16- or 24-byte key (32 or 48 hex
                 ' digits) and an 8-byte IV (16 hex digits). Defaults are CBC with PKCS7 padding.
                 ' The output is Base64.
-                Using encryStream As System.Security.Cryptography.ICryptoTransform = des.CreateEncryptor(HexToByte(key), HexToByte(iv))
-                    Using cs As New System.Security.Cryptography.CryptoStream(ms, encryStream, System.Security.Cryptography.CryptoStreamMode.Write)
+                Using encryptor As System.Security.Cryptography.ICryptoTransform = des.CreateEncryptor(HexToByte(key), HexToByte(iv))
+                    Using cs As New System.Security.Cryptography.CryptoStream(ms, encryptor, System.Security.Cryptography.CryptoStreamMode.Write)
 
                         Dim bytes As Byte() = Encoding.UTF8.GetBytes(self)
                         cs.Write(bytes, 0, bytes.Length)
@@ -228,8 +228,8 @@ Public Module [String]
 
         Using des As System.Security.Cryptography.TripleDES = System.Security.Cryptography.TripleDES.Create()
             Using ms As New IO.MemoryStream()
-                Using encryStream As System.Security.Cryptography.ICryptoTransform = des.CreateDecryptor(HexToByte(key), HexToByte(iv))
-                    Using cs As New System.Security.Cryptography.CryptoStream(ms, encryStream, System.Security.Cryptography.CryptoStreamMode.Write)
+                Using decryptor As System.Security.Cryptography.ICryptoTransform = des.CreateDecryptor(HexToByte(key), HexToByte(iv))
+                    Using cs As New System.Security.Cryptography.CryptoStream(ms, decryptor, System.Security.Cryptography.CryptoStreamMode.Write)
 
                         ' Needs the same key and IV as Encrypt. Invalid Base64 or padding throws.
                         Dim bytes As Byte() = Convert.FromBase64String(self)
@@ -280,12 +280,10 @@ Public Module [String]
     ''' <remarks></remarks>
     <Extension()>
     Public Function ToRndString(ByVal self As String, ByVal lowerBound As Integer, ByVal upperBound As Integer) As String
-        Dim str As String = self
         ' Randomize reseeds from the timer on every call. The appended integer lies from
         ' lowerBound to upperBound inclusive. For example, "id" with 1 and 6 can give "id4".
         Randomize()
-        str += CStr(CInt(Int((upperBound - lowerBound + 1) * Rnd() + lowerBound)))
-        Return str
+        Return self & CStr(CInt(Int((upperBound - lowerBound + 1) * Rnd() + lowerBound)))
     End Function
 
 
@@ -329,8 +327,7 @@ Public Module [String]
     <Extension()>
     Public Function ToGuid(ByVal self As String) As Guid
         ' Throws for text not in a Guid format.
-        Dim g As New Guid(self)
-        Return g
+        Return New Guid(self)
     End Function
 
     ''' <summary>
@@ -371,8 +368,7 @@ Public Module [String]
         ' Returns Base64 of the 20-byte digest of the UTF-8 bytes, not hex, so the result is
         ' always 28 characters.
         Using sha As New System.Security.Cryptography.SHA1CryptoServiceProvider()
-            Dim encode As Byte() = sha.ComputeHash(Encoding.UTF8.GetBytes(self))
-            Return Convert.ToBase64String(encode)
+            Return Convert.ToBase64String(sha.ComputeHash(Encoding.UTF8.GetBytes(self)))
         End Using
     End Function
 End Module
