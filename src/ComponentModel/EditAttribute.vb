@@ -108,7 +108,7 @@ Public NotInheritable Class EditAttribute
     Public Overrides Function IsDefaultAttribute() As Boolean
         ' Equals(Default) already matches every attribute built with No's values, so _isDefault
         ' agrees with it here.
-        Return If(Equals([Default]), True, _isDefault)
+        Return Equals([Default]) OrElse _isDefault
     End Function
 End Class
 
@@ -177,7 +177,7 @@ Public NotInheritable Class WebEditorAttribute
     Private _isDefault As Boolean
 
     Public Overrides Function IsDefaultAttribute() As Boolean
-        Return If(Equals([Default]), True, _isDefault)
+        Return Equals([Default]) OrElse _isDefault
     End Function
 End Class
 End Namespace

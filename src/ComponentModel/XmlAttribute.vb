@@ -89,7 +89,7 @@ Public NotInheritable Class XmlAttribute
     ''' True for values equal to No and Default: not Xmlable, Tag, unnamed, no CData.
     ''' </summary>
     Public Overrides Function IsDefaultAttribute() As Boolean
-        Return If(Equals([Default]), True, _isDefault)
+        Return Equals([Default]) OrElse _isDefault
     End Function
 End Class
 End Namespace
